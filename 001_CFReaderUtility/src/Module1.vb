@@ -22,6 +22,7 @@ Module Module1
         Do While bTimeElapsed = False And cRecString = ""
             System.Windows.Forms.Application.DoEvents()
         Loop
+        FormMDI.Timer1.Enabled = False
 
         If bTimeElapsed = True Then
             SendCommand = False

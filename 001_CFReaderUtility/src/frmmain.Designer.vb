@@ -174,6 +174,7 @@ Partial Class FrmMain
         'FrmMain
         '
         Me.BackColor = System.Drawing.Color.DarkGray
+        Me.ClientSize = New System.Drawing.Size(240, 292)
         Me.ControlBox = False
         Me.Controls.Add(Me.ListBox1)
         Me.Controls.Add(Me.Button3)

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports Xunit
-
 ''' <summary>
 ''' Clicks FMain's buttons against the t4w stand-in: T4W_PORT places the reader, T4W_TAG the tag.
 ''' </summary>
