@@ -46,8 +46,6 @@ Public Class FrmMain
                 SerialConnection2.Write("DN")
                 SerialConnection2.Close()
             End If
-
-            Me.Close()
         Catch
         End Try
     End Sub
@@ -79,7 +77,11 @@ Public Class FrmMain
 
     Private Sub btnDisconnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDisconnect.Click
         Try
-            SerialConnection2.Write("DN")
+            ' The port closes even when "DN" cannot be sent, for example when the reader is gone.
+            Try
+                SerialConnection2.Write("DN")
+            Catch
+            End Try
             SerialConnection2.Close()
             btnDisconnect.Enabled = False
             btnRead.Enabled = False
@@ -113,7 +115,7 @@ Public Class FrmMain
         ' cleaned and listed.
         If bAcc = -1 Then
             cTemp += SerialConnection2.ReadToEnd()
-            If InStr(vbCr, cTemp) > 0 Or InStr(cTemp, vbCr) > 0 Then
+            If InStr(cTemp, vbCr) > 0 Then
                 cTemp = Clean(cTemp)
                 ListBox1.Items.Add(cTemp)
                 cTemp = ""

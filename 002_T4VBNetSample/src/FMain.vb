@@ -100,6 +100,8 @@ Public Class FMain
         Next
         RetCode = T4WriteData(0, 4, Data(0))
         Log("Result = " & RetCode)
+        If RetCode <> T4_NOERROR Then Exit Function
+        DoWrite = True
     End Function
 
     ''' <summary>
