@@ -14,13 +14,13 @@ Partial Class FrmMain
     Friend WithEvents cboComPort As System.Windows.Forms.ComboBox
     Friend WithEvents btnRead As System.Windows.Forms.Button
     Friend WithEvents SerialConnection2 As Charon.Communications.SerialConnection
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnStopRead As System.Windows.Forms.Button
+    Friend WithEvents btnGetVersion As System.Windows.Forms.Button
     Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents btnInquire As System.Windows.Forms.Button
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -40,9 +40,9 @@ Partial Class FrmMain
         Me.btnDisconnect = New System.Windows.Forms.Button()
         Me.btnConnect = New System.Windows.Forms.Button()
         Me.SerialConnection2 = New Charon.Communications.SerialConnection()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
+        Me.btnStopRead = New System.Windows.Forms.Button()
+        Me.btnGetVersion = New System.Windows.Forms.Button()
+        Me.btnInquire = New System.Windows.Forms.Button()
         Me.Timer1 = New System.Windows.Forms.Timer()
         Me.ListBox1 = New System.Windows.Forms.ListBox()
         '
@@ -144,26 +144,26 @@ Partial Class FrmMain
         Me.SerialConnection2.XoffChar = CType(19, Byte)
         Me.SerialConnection2.XonChar = CType(17, Byte)
         '
-        'Button1
+        'btnStopRead
         '
-        Me.Button1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
-        Me.Button1.Location = New System.Drawing.Point(128, 208)
-        Me.Button1.Size = New System.Drawing.Size(104, 24)
-        Me.Button1.Text = "Stop Read"
+        Me.btnStopRead.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
+        Me.btnStopRead.Location = New System.Drawing.Point(128, 208)
+        Me.btnStopRead.Size = New System.Drawing.Size(104, 24)
+        Me.btnStopRead.Text = "Stop Read"
         '
-        'Button2
+        'btnGetVersion
         '
-        Me.Button2.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
-        Me.Button2.Location = New System.Drawing.Point(128, 240)
-        Me.Button2.Size = New System.Drawing.Size(104, 24)
-        Me.Button2.Text = "Get Version"
+        Me.btnGetVersion.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
+        Me.btnGetVersion.Location = New System.Drawing.Point(128, 240)
+        Me.btnGetVersion.Size = New System.Drawing.Size(104, 24)
+        Me.btnGetVersion.Text = "Get Version"
         '
-        'Button3
+        'btnInquire
         '
-        Me.Button3.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
-        Me.Button3.Location = New System.Drawing.Point(8, 240)
-        Me.Button3.Size = New System.Drawing.Size(112, 24)
-        Me.Button3.Text = "Inquire Reader"
+        Me.btnInquire.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
+        Me.btnInquire.Location = New System.Drawing.Point(8, 240)
+        Me.btnInquire.Size = New System.Drawing.Size(112, 24)
+        Me.btnInquire.Text = "Inquire Reader"
         '
         'ListBox1
         '
@@ -177,9 +177,9 @@ Partial Class FrmMain
         Me.ClientSize = New System.Drawing.Size(240, 292)
         Me.ControlBox = False
         Me.Controls.Add(Me.ListBox1)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnInquire)
+        Me.Controls.Add(Me.btnGetVersion)
+        Me.Controls.Add(Me.btnStopRead)
         Me.Controls.Add(Me.btnRead)
         Me.Controls.Add(Me.btnDisconnect)
         Me.Controls.Add(Me.btnConnect)

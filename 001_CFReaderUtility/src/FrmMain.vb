@@ -31,9 +31,9 @@ Public Class FrmMain
         btnConnect.Enabled = True
         btnDisconnect.Enabled = False
         btnRead.Enabled = False
-        Button1.Enabled = False
-        Button2.Enabled = False
-        Button3.Enabled = False
+        btnStopRead.Enabled = False
+        btnGetVersion.Enabled = False
+        btnInquire.Enabled = False
         btnConnect.Focus()
     End Sub
 
@@ -66,9 +66,9 @@ Public Class FrmMain
             btnDisconnect.Enabled = True
             btnRead.Enabled = True
             cboComPort.Enabled = False
-            Button1.Enabled = True
-            Button2.Enabled = True
-            Button3.Enabled = True
+            btnStopRead.Enabled = True
+            btnGetVersion.Enabled = True
+            btnInquire.Enabled = True
             Me.Focus()
         Catch ex As Exception
             MsgBox("Could not connect to serial port '" + SerialConnection2.PortName + "': please check port name and availability.  The error message received was: " + ex.Message)
@@ -87,9 +87,9 @@ Public Class FrmMain
             btnRead.Enabled = False
             btnConnect.Enabled = True
             cboComPort.Enabled = True
-            Button1.Enabled = False
-            Button2.Enabled = False
-            Button3.Enabled = False
+            btnStopRead.Enabled = False
+            btnGetVersion.Enabled = False
+            btnInquire.Enabled = False
         Catch
         End Try
     End Sub
@@ -126,11 +126,11 @@ Public Class FrmMain
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnStopRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStopRead.Click
         If SerialConnection2.IsOpen Then SerialConnection2.Write("S")
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnGetVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetVersion.Click
         If SerialConnection2.IsOpen Then
             ' Same listing mode as Continuous Read, so the version reply goes to the list.
             bAcc = -1
@@ -149,7 +149,7 @@ Public Class FrmMain
         frmAbt.Show()
     End Sub
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub btnInquire_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInquire.Click
         Dim cOut As String
 
         ' Each query waits up to 2000 ms, and the first timeout stops the rest. cRecString is

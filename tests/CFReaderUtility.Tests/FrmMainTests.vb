@@ -60,7 +60,7 @@ Public Class FrmMainTests
     End Function
 
     Private Function ReaderButtons() As Button()
-        Return {FormMDI.btnDisconnect, FormMDI.btnRead, FormMDI.Button1, FormMDI.Button2, FormMDI.Button3}
+        Return {FormMDI.btnDisconnect, FormMDI.btnRead, FormMDI.btnStopRead, FormMDI.btnGetVersion, FormMDI.btnInquire}
     End Function
 
     <Fact>
@@ -102,7 +102,7 @@ Public Class FrmMainTests
         Connect(FullReader)
         FormMDI.btnRead.PerformClick()
         WaitFor(Function() FormMDI.ListBox1.Items.Count > 0)
-        FormMDI.Button1.PerformClick()
+        FormMDI.btnStopRead.PerformClick()
         WaitFor(Function() ReaderTook("S"))
         WaitFor(Function() False, 0.2)
         Dim Count As Integer = FormMDI.ListBox1.Items.Count
@@ -113,7 +113,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub GetVersion_ListsTheReadersVersion()
         Connect(FullReader)
-        FormMDI.Button2.PerformClick()
+        FormMDI.btnGetVersion.PerformClick()
         WaitFor(Function() FormMDI.ListBox1.Items.Count > 0)
         Assert.Equal({"2.1"}, Listed())
     End Sub
@@ -121,7 +121,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub InquireReader_ListsTheRegisters()
         Connect(FullReader)
-        FormMDI.Button3.PerformClick()
+        FormMDI.btnInquire.PerformClick()
         Assert.Equal({"Device ID  : 1-2-3-4-5", "Station ID : 7", "Protocol   : ASCII", "Binary WD Timer : 10"}, Listed())
     End Sub
 
@@ -129,7 +129,7 @@ Public Class FrmMainTests
     Public Sub InquireReader_RegisterWithoutAnswer_EndsWithTimeoutAfterTwoSeconds()
         Connect("00=1 01=2 02=3 03=4 04=5 0A=7 0B=ASCII")
         Dim Started As DateTime = DateTime.Now
-        FormMDI.Button3.PerformClick()
+        FormMDI.btnInquire.PerformClick()
         Assert.InRange((DateTime.Now - Started).TotalSeconds, 1.9, 3)
         Assert.Equal({"Device ID  : 1-2-3-4-5", "Station ID : 7", "Protocol   : ASCII", "Timeout !"}, Listed())
     End Sub
@@ -138,9 +138,9 @@ Public Class FrmMainTests
     Public Sub InquireReader_AgainNearlyTwoSecondsLater_HasNoTimeout()
         Connect(FullReader)
         Dim Started As DateTime = DateTime.Now
-        FormMDI.Button3.PerformClick()
+        FormMDI.btnInquire.PerformClick()
         WaitFor(Function() DateTime.Now > Started.AddSeconds(1.9))
-        FormMDI.Button3.PerformClick()
+        FormMDI.btnInquire.PerformClick()
         Assert.DoesNotContain("Timeout !", Listed())
     End Sub
 
