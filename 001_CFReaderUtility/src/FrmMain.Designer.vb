@@ -7,7 +7,7 @@ Partial Class FrmMain
     End Sub
 
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuClear As System.Windows.Forms.MenuItem
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents btnDisconnect As System.Windows.Forms.Button
     Friend WithEvents btnConnect As System.Windows.Forms.Button
@@ -16,10 +16,10 @@ Partial Class FrmMain
     Friend WithEvents SerialConnection2 As Charon.Communications.SerialConnection
     Friend WithEvents btnStopRead As System.Windows.Forms.Button
     Friend WithEvents btnGetVersion As System.Windows.Forms.Button
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
     Friend WithEvents btnInquire As System.Windows.Forms.Button
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
@@ -29,11 +29,11 @@ Partial Class FrmMain
     Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(FrmMain))
         Me.MainMenu1 = New System.Windows.Forms.MainMenu()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem()
+        Me.mnuFile = New System.Windows.Forms.MenuItem()
+        Me.mnuClear = New System.Windows.Forms.MenuItem()
+        Me.mnuExit = New System.Windows.Forms.MenuItem()
+        Me.mnuHelp = New System.Windows.Forms.MenuItem()
+        Me.mnuAbout = New System.Windows.Forms.MenuItem()
         Me.Label12 = New System.Windows.Forms.Label()
         Me.cboComPort = New System.Windows.Forms.ComboBox()
         Me.btnRead = New System.Windows.Forms.Button()
@@ -48,31 +48,31 @@ Partial Class FrmMain
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem1)
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem2)
+        Me.MainMenu1.MenuItems.Add(Me.mnuFile)
+        Me.MainMenu1.MenuItems.Add(Me.mnuHelp)
         '
-        'MenuItem1
+        'mnuFile
         '
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem4)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem6)
-        Me.MenuItem1.Text = "File"
+        Me.mnuFile.MenuItems.Add(Me.mnuClear)
+        Me.mnuFile.MenuItems.Add(Me.mnuExit)
+        Me.mnuFile.Text = "File"
         '
-        'MenuItem4
+        'mnuClear
         '
-        Me.MenuItem4.Text = "Clear"
+        Me.mnuClear.Text = "Clear"
         '
-        'MenuItem6
+        'mnuExit
         '
-        Me.MenuItem6.Text = "Exit"
+        Me.mnuExit.Text = "Exit"
         '
-        'MenuItem2
+        'mnuHelp
         '
-        Me.MenuItem2.MenuItems.Add(Me.MenuItem3)
-        Me.MenuItem2.Text = "Help"
+        Me.mnuHelp.MenuItems.Add(Me.mnuAbout)
+        Me.mnuHelp.Text = "Help"
         '
-        'MenuItem3
+        'mnuAbout
         '
-        Me.MenuItem3.Text = "About CFReaderUtility"
+        Me.mnuAbout.Text = "About CFReaderUtility"
         '
         'Label12
         '

@@ -147,14 +147,14 @@ Public Class FrmMainTests
     <Fact>
     Public Sub FileClear_EmptiesTheList()
         FormMDI.ListBox1.Items.Add("TAG1")
-        FormMDI.MenuItem4.PerformClick()
+        FormMDI.mnuClear.PerformClick()
         Assert.Empty(Listed())
     End Sub
 
     <Fact>
     Public Sub FileExit_SendsDNAndCloses()
         Connect(FullReader)
-        FormMDI.MenuItem6.PerformClick()
+        FormMDI.mnuExit.PerformClick()
         WaitFor(Function() ReaderTook("DN"))
         Assert.True(ReaderTook("DN"))
         Assert.False(FormMDI.Visible)
@@ -163,7 +163,7 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub HelpAbout_OpensTheAboutWindowThatOKCloses()
-        FormMDI.MenuItem3.PerformClick()
+        FormMDI.mnuAbout.PerformClick()
         Dim About As FrmAbout = Application.OpenForms.OfType(Of FrmAbout)().Single()
         Assert.Equal("About CFReaderUtility", About.Text)
         About.btnOK.PerformClick()
