@@ -98,7 +98,7 @@ Public Class FrmMain
         If SerialConnection2.IsOpen Then
             ' True (-1) makes DataAvailable list each reply instead of handing it to SendCommand.
             ' Emptying cTemp keeps an earlier fragment from being prefixed to the next line.
-            bAcc = -1
+            bAcc = True
             cTemp = ""
             SerialConnection2.Flush()
             SerialConnection2.Write("C")
@@ -113,7 +113,7 @@ Public Class FrmMain
     Private Sub SerialConnection2_DataAvailable(ByVal sender As Object, ByVal e As System.EventArgs) Handles SerialConnection2.DataAvailable
         ' Chunks accumulate in cTemp until a carriage return arrives, then the whole line is
         ' cleaned and listed.
-        If bAcc = -1 Then
+        If bAcc = True Then
             cTemp += SerialConnection2.ReadToEnd()
             If InStr(cTemp, vbCr) > 0 Then
                 cTemp = Clean(cTemp)
@@ -133,7 +133,7 @@ Public Class FrmMain
     Private Sub btnGetVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetVersion.Click
         If SerialConnection2.IsOpen Then
             ' Same listing mode as Continuous Read, so the version reply goes to the list.
-            bAcc = -1
+            bAcc = True
             cTemp = ""
             SerialConnection2.Flush()
             SerialConnection2.Write("V")
@@ -218,7 +218,7 @@ Public Class FrmMain
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Ends the wait loop in SendCommand.
-        bTimeElapsed = -1
+        bTimeElapsed = True
     End Sub
 
     Private Sub mnuClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuClear.Click
