@@ -52,7 +52,7 @@ Public Class FrmMain
 
     Private Sub btnConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnect.Click
         Try
-            SerialConnection2.PortName = CStr(cboComPort.Text)
+            SerialConnection2.PortName = cboComPort.Text
             ' These settings replace the designer's 19200 baud when connecting.
             SerialConnection2.BaudRate = 9600
             SerialConnection2.DataBits = 8

@@ -108,11 +108,11 @@ Public Class FMain
     ''' T4DeInit runs first so any open connection is released before T4Init. Its result is ignored,
     ''' so it also runs when nothing is open.
     ''' </summary>
-    Private Sub Open(ByVal COMPortString)
+    Private Sub Open(ByVal COMPortString As String)
         Dim RetCode As Integer
         T4DeInit()
         Log("T4Init(""" & COMPortString & """)")
-        RetCode = T4Init(CStr(COMPortString))
+        RetCode = T4Init(COMPortString)
         Log("Result = " & RetCode)
     End Sub
 
